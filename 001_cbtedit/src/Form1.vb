@@ -131,7 +131,7 @@ Public Class Form1
                 Case "crd"
                     'x,y座標の場合 円で指定された大きさ内を描画
                     i = CInt(Mid$(chml(lbi, seli, 2), 3, 1))
-                    Select Case Left$(chml(lbi, seli, 2), 1)
+                    Select Case Microsoft.VisualBasic.Left$(chml(lbi, seli, 2), 1)
                         Case "x"
                             x = CInt(chmv(lbi, gseli, seli))
                             ' The partner coordinate is looked up by name, so the x and y items

@@ -194,6 +194,92 @@ Public Module cbteditf
         End Try
     End Sub
 
+    'ｷｬﾗﾌｧｲﾙの読み込み
+    Public Sub LoadChara(ByVal fpath As String)
+        Try
+            Dim sr As New System.IO.StreamReader(fpath)
+            Dim s, c0, c1 As String
+            Dim li, gi, acc, x, y As Integer
+            ' The old turret direction of each turret, turned by SetDirct once the file is read.
+            Dim dirct(9) As String
+
+            ' Values that the file doesn't name keep the list defaults, as after File > New.
+            For gi = 0 To 9
+                For acc = 0 To 64
+                    chmv(0, gi, acc) = chml(0, acc, 4)
+                    chmv(1, gi, acc) = chml(1, acc, 4)
+                Next
+                guse(gi) = False
+                SetGUse(gi)
+            Next
+            Dim g As Graphics = Graphics.FromImage(ppic)
+            g.Clear(Color.White)
+            g.Dispose()
+
+            ' Body lines fill list 0, slot 0; a "*n" line starts turret n of list 1.
+            li = 0
+            gi = 0
+            Do
+                s = sr.ReadLine
+                If Left(s, 1) = "*" Then
+                    li = 1
+                    gi = CInt(Mid(s, 2))
+                    Continue Do
+                End If
+                DvEq(s, c0, c1)
+                ConvBefDvL(c0)
+                Select Case c0
+                    Case "#edit:trpc"
+                        CommForm1.PBSelTrpColor.BackColor = DecHKEX(c1)
+                    Case "pic"
+                        DrawWithPData(DecPic(c1, 30, 120))
+                        For y = 0 To 119
+                            For x = 0 To 14
+                                ' White over a white mask pixel was transparent when saved.
+                                If (ppic.GetPixel(x + 15, y).ToArgb = Color.White.ToArgb) And (ppic.GetPixel(x, y).ToArgb = Color.White.ToArgb) Then
+                                    ppic.SetPixel(x, y, CommForm1.PBSelTrpColor.BackColor)
+                                End If
+                            Next
+                        Next
+                    Case "use"
+                        guse(gi) = CBool(c1)
+                        SetGUse(gi)
+                    Case "typev"
+                        For acc = 1 To 3
+                            chmv(1, gi, GetV("typev(" & acc & ")", 1)) = CStr(CDbl(Mid(c1, acc * 3 - 2, 3)))
+                        Next
+                    Case "x", "y"
+                        For acc = 1 To 4
+                            chmv(1, gi, GetV(c0 & "(" & acc & ")", 1)) = CStr(CInt(Mid(c1, acc * 3 - 2, 3)))
+                        Next
+                    Case "dirct"
+                        dirct(gi) = c1
+                    Case Else
+                        acc = GetV(c0, li)
+                        If acc <> -1 Then
+                            If chml(li, acc, 0) = "clr" Then
+                                c1 = LoadColor(c1)
+                            End If
+                            chmv(li, gi, acc) = c1
+                        End If
+                End Select
+            Loop Until s Is Nothing
+            sr.Close()
+
+            For gi = 0 To 9
+                If dirct(gi) <> "" Then
+                    SetDirct(dirct(gi), CInt(chmv(1, gi, GetV("amin", 1))), CInt(chmv(1, gi, GetV("amax", 1))), CInt(chmv(1, gi, GetV("aspd", 1))), _
+                        chmv(1, gi, GetV("angle", 1)), chmv(1, gi, GetV("amin", 1)), chmv(1, gi, GetV("amax", 1)), chmv(1, gi, GetV("aspd", 1)), chmv(1, gi, GetV("alock", 1)))
+                End If
+            Next
+            DrawPPicP()
+            CommForm1.TabControl1.SelectedIndex = 0
+
+        Catch e As Exception
+            MsgBox("ｷｬﾗﾌｧｲﾙ読み込み時にｴﾗｰが発生しました。" & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)
+        End Try
+    End Sub
+
     'ﾘｽﾄﾌｧｲﾙの読み取り
     Public Sub LoadList(ByVal fpath As String)
 
@@ -689,7 +775,7 @@ Public Module cbteditf
         End Select
 
         Select Case w
-            Case "xy"
+            Case "xy", "x", "y"
             ' Mirroring maps the centre to 180 minus it and reverses the turn speed, so 30 to 90
             ' becomes 90 to 150 with centre 120. "x-y" uses 360 minus the centre instead. "-x-y"
             ' turns by 180 and keeps the speed.

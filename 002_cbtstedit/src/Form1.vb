@@ -584,4 +584,8 @@ Public Class Form1
 	Private Sub TBStr_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBStr.TextChanged
 		chmv(seli) = TBStr.Text
 	End Sub
+
+	Private Sub MenuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuExit.Click
+		End
+	End Sub
 End Class

@@ -1,0 +1,139 @@
+Imports System.Collections.Generic
+Imports System.IO
+Imports System.Linq
+Imports System.Reflection
+
+' The tests share the editors' module state, so they run one at a time in one collection.
+<CollectionDefinition("editors")>
+Public Class EditorsCollection
+    Implements ICollectionFixture(Of Folder)
+End Class
+
+''' <summary>
+''' The editors read their lists from Application.StartupPath, which in a test run is the test
+''' host's folder: the lists and the cbtank.exe stand-in are put there for the run.
+''' </summary>
+Public Class Folder
+    Implements IDisposable
+
+    Public Shared ReadOnly Files() As String = {"list.cbl", "conv.cbl", "stglist.cbl", "cbtank.exe"}
+
+    Public Sub New()
+        For Each f In Files
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, f), Path.Combine(Application.StartupPath, f), True)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Files
+            File.Delete(Path.Combine(Application.StartupPath, f))
+        Next
+    End Sub
+End Class
+
+''' <summary>
+''' Drives the editors as a person would. Each modal dialog that the code opens (a message box,
+''' a file or colour dialog, a form of the editor) is answered from a timer, in the order given.
+''' </summary>
+Public Module Drive
+
+    ''' <summary>The texts of the message boxes answered so far.</summary>
+    Public Said As New List(Of String)
+    Private ReadOnly answers As New Queue(Of Action(Of Form))
+    Private ReadOnly answered As New List(Of Form)
+    Private timer As Timer
+
+    Public Sub Answer(ByVal ParamArray replies() As Action(Of Form))
+        For Each r In replies
+            answers.Enqueue(r)
+        Next
+        If timer Is Nothing Then
+            timer = New Timer With {.Interval = 50}
+            AddHandler timer.Tick, AddressOf Tick
+            timer.Start()
+        End If
+    End Sub
+
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+        answered.RemoveAll(Function(f) Not f.Visible)
+        Dim dlg As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+        If dlg Is Nothing OrElse answered.Contains(dlg) OrElse answers.Count = 0 Then Return
+        answered.Add(dlg)
+        Dim text As FieldInfo = dlg.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If text IsNot Nothing Then Said.Add(CStr(text.GetValue(dlg)))
+        answers.Dequeue()(dlg)
+    End Sub
+
+    ''' <summary>Waits until every answer was given, then stops the timer.</summary>
+    Public Sub AllAnswered()
+        WaitFor(Function() answers.Count = 0)
+        timer.Dispose()
+        timer = Nothing
+        answered.Clear()
+    End Sub
+
+    Public Sub WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
+        Dim until As Date = Now.AddSeconds(seconds)
+        Do Until done()
+            Assert.True(Now < until, "timed out")
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Public Function Press(ByVal text As String) As Action(Of Form)
+        Return Sub(f) Controls(f).OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
+    End Function
+
+    ''' <summary>Types the path into a file dialog and presses Open or Save.</summary>
+    Public Function PickFile(ByVal path As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim box As FieldInfo = GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance)
+                   CType(box.GetValue(Owner(f)), ComboBox).Text = path
+                   Controls(f).OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+               End Sub
+    End Function
+
+    Public Function PickColor(ByVal c As Color) As Action(Of Form)
+        Return Sub(f)
+                   CType(Owner(f), ColorDialog).Color = c
+                   Press("OK")(f)
+               End Sub
+    End Function
+
+    Private Function Owner(ByVal f As Form) As CommonDialog
+        Return CType(f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), CommonDialog)
+    End Function
+
+    Public Function Controls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Controls(k)))
+    End Function
+
+    ''' <summary>Raises a mouse event of the control, as the left button would.</summary>
+    Public Sub Mouse(ByVal c As Control, ByVal evt As String, ByVal x As Integer, ByVal y As Integer)
+        GetType(Control).GetMethod("On" & evt, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
+    Public Function Shown(Of T As {Form, New})() As T
+        Dim f As New T
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Public Function TempFile(ByVal ext As String) As String
+        Return Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ext)
+    End Function
+
+    ''' <summary>Saves a bitmap of w by h filled with c.</summary>
+    Public Function Picture(ByVal w As Integer, ByVal h As Integer, ByVal c As Color) As String
+        Dim p As String = TempFile(".bmp")
+        Using b As New Bitmap(w, h)
+            Using g As Graphics = Graphics.FromImage(b)
+                g.Clear(c)
+            End Using
+            b.Save(p, Imaging.ImageFormat.Bmp)
+        End Using
+        Return p
+    End Function
+End Module
