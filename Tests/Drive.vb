@@ -61,21 +61,34 @@ Public Module Drive
         answered.Add(dlg)
         Dim text As FieldInfo = dlg.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         If text IsNot Nothing Then Said.Add(CStr(text.GetValue(dlg)))
-        answers.Dequeue()(dlg)
+        ' Answered after the tick, so that a dialog which the answer opens gets the next one.
+        dlg.BeginInvoke(answers.Dequeue(), dlg)
     End Sub
 
-    ''' <summary>Waits until every answer was given, then stops the timer.</summary>
+    ''' <summary>Waits until every answer was given.</summary>
     Public Sub AllAnswered()
-        WaitFor(Function() answers.Count = 0)
+        Dim left As Integer
+        Try
+            WaitFor(Function() answers.Count = 0)
+        Finally
+            left = Finish()
+        End Try
+        Assert.Equal(0, left)
+    End Sub
+
+    ''' <summary>Stops answering, and tells how many answers no dialog asked for.</summary>
+    Public Function Finish() As Integer
+        Finish = answers.Count
+        answers.Clear()
+        answered.Clear()
         timer.Dispose()
         timer = Nothing
-        answered.Clear()
-    End Sub
+    End Function
 
     Public Sub WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
         Dim until As Date = Now.AddSeconds(seconds)
         Do Until done()
-            Assert.True(Now < until, "timed out")
+            Assert.True(Now < until, "timed out after: " & String.Join(" | ", Said) & String.Join(",", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & f.Modal & f.Visible)))
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop
