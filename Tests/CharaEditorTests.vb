@@ -318,9 +318,9 @@ Public Class CharaEditorTests
     <Fact>
     Public Sub SaveForSubmissionWithABlankFieldSavesNothing()
         Using f = Shown(Of Form1)()
-            Answer(Fill("tank", "", "hello"), Press("Cancel"))
+            Answer(Fill("tank", "", "hello"))
             f.MenuSaveSend.PerformClick()
-            Assert.Equal(1, Finish())
+            AllAnswered()
         End Using
     End Sub
 

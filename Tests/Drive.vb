@@ -39,56 +39,66 @@ Public Module Drive
 
     ''' <summary>The texts of the message boxes answered so far.</summary>
     Public Said As New List(Of String)
+    ''' <summary>The dialogs that opened with no answer given for them; they are closed.</summary>
+    Private ReadOnly unasked As New List(Of String)
     Private ReadOnly answers As New Queue(Of Action(Of Form))
     Private ReadOnly answered As New List(Of Form)
-    Private timer As Timer
+
+    ''' <summary>
+    ''' Shows a new form of the editor, so that its Load runs, and answers dialogs until the form
+    ''' is disposed; then a dialog that was given no answer fails the test.
+    ''' </summary>
+    Public Function Shown(Of T As {Form, New})() As T
+        Dim f As New T
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, AddressOf Tick
+        AddHandler f.Disposed, Sub()
+                                   timer.Dispose()
+                                   answers.Clear()
+                                   answered.Clear()
+                                   Dim left() As String = unasked.ToArray()
+                                   unasked.Clear()
+                                   Assert.Empty(left)
+                               End Sub
+        timer.Start()
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
 
     Public Sub Answer(ByVal ParamArray replies() As Action(Of Form))
         For Each r In replies
             answers.Enqueue(r)
         Next
-        If timer Is Nothing Then
-            timer = New Timer With {.Interval = 50}
-            AddHandler timer.Tick, AddressOf Tick
-            timer.Start()
-        End If
     End Sub
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
         answered.RemoveAll(Function(f) Not f.Visible)
         Dim dlg As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
-        If dlg Is Nothing OrElse answered.Contains(dlg) OrElse answers.Count = 0 Then Return
+        If dlg Is Nothing OrElse answered.Contains(dlg) Then Return
         answered.Add(dlg)
-        Dim text As FieldInfo = dlg.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        If text IsNot Nothing Then Said.Add(CStr(text.GetValue(dlg)))
+        Dim field As FieldInfo = dlg.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim text As String = If(field Is Nothing, dlg.Text, CStr(field.GetValue(dlg)))
+        If answers.Count = 0 Then
+            unasked.Add(text)
+            dlg.BeginInvoke(New Action(AddressOf dlg.Close))
+            Return
+        End If
+        If field IsNot Nothing Then Said.Add(text)
         ' Answered after the tick, so that a dialog which the answer opens gets the next one.
         dlg.BeginInvoke(answers.Dequeue(), dlg)
     End Sub
 
-    ''' <summary>Waits until every answer was given.</summary>
+    ''' <summary>Waits until every answer was given, and no dialog opened unasked.</summary>
     Public Sub AllAnswered()
-        Dim left As Integer
-        Try
-            WaitFor(Function() answers.Count = 0)
-        Finally
-            left = Finish()
-        End Try
-        Assert.Equal(0, left)
+        WaitFor(Function() answers.Count = 0 OrElse unasked.Count > 0)
+        Assert.Empty(unasked)
     End Sub
-
-    ''' <summary>Stops answering, and tells how many answers no dialog asked for.</summary>
-    Public Function Finish() As Integer
-        Finish = answers.Count
-        answers.Clear()
-        answered.Clear()
-        timer.Dispose()
-        timer = Nothing
-    End Function
 
     Public Sub WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
         Dim until As Date = Now.AddSeconds(seconds)
         Do Until done()
-            Assert.True(Now < until, "timed out after: " & String.Join(" | ", Said) & String.Join(",", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & f.Modal & f.Visible)))
+            Assert.True(Now < until, "timed out after: " & String.Join(" | ", Said.Concat(unasked)))
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop
@@ -126,13 +136,6 @@ Public Module Drive
     Public Sub Mouse(ByVal c As Control, ByVal evt As String, ByVal x As Integer, ByVal y As Integer)
         GetType(Control).GetMethod("On" & evt, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
     End Sub
-
-    Public Function Shown(Of T As {Form, New})() As T
-        Dim f As New T
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
 
     Public Function TempFile(ByVal ext As String) As String
         Return Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ext)
