@@ -137,6 +137,8 @@ Public Class CharaEditorTests
             f.BtGun.PerformClick()
             Assert.True(guse(3))
             Assert.Equal("砲塔 [ 3 ] - 有効", f.ComboBox1.Items(3))
+            Assert.Equal("この砲塔を無効にする(&U)", f.BtGun.Text)
+            Assert.True(f.MenuTrCopy.Enabled)
             Assert.True(f.ListBox2.Enabled)
             f.ListBox2.SelectedIndex = Row("x(2)")
             f.TBNum.Text = "20"
@@ -145,6 +147,8 @@ Public Class CharaEditorTests
             Assert.Equal(Color.Red.ToArgb, CType(f.PBPrev.Image, Bitmap).GetPixel(29, 2).ToArgb)
             f.BtGun.PerformClick()
             Assert.False(guse(3))
+            Assert.Equal("この砲塔を有効にする(&U)", f.BtGun.Text)
+            Assert.False(f.MenuTrCopy.Enabled)
             Assert.False(f.ListBox2.Enabled)
         End Using
     End Sub

@@ -456,6 +456,8 @@ Public Class Form1
 
             guse(gseli) = False
             ComboBox1.Items.Item(gseli) = "砲塔 [ " & gseli & " ] - 無効"
+            ' Windows raises SelectedIndexChanged when the selected item is replaced; Mono doesn't.
+            ComboBox1_SelectedIndexChanged(ComboBox1, e)
             LB(1).Enabled = False
             PnNum.Visible = False
             TBStr.Visible = False
@@ -467,6 +469,7 @@ Public Class Form1
 
             guse(gseli) = True
             ComboBox1.Items.Item(gseli) = "砲塔 [ " & gseli & " ] - 有効"
+            ComboBox1_SelectedIndexChanged(ComboBox1, e)
             LB(1).Enabled = True
             ' Selecting item 0 raises LB_SelectIndexChanged, which opens the editor for the first
             ' setting.

@@ -15,6 +15,14 @@ Module cbtank
                 Case "ver"
                     Console.WriteLine("cbtank.exe stand-in, not the game")
                 Case "testch", "teststg"
+                    ' The editors hand "<folder>\<file>", and Mono's command line drops the
+                    ' backslash: the separator is put back where it gives a file that exists.
+                    Dim given As String = path
+                    Dim cut As Integer = Len(given)
+                    Do Until System.IO.File.Exists(path) Or cut <= 1
+                        cut -= 1
+                        path = Left(given, cut) & "/" & Mid(given, cut + 1)
+                    Loop
                     Dim lines() As String = System.IO.File.ReadAllLines(path)
                     Console.WriteLine(key & ": " & path)
                     Console.WriteLine(lines(0))
