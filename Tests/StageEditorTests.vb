@@ -7,14 +7,9 @@ Imports cbtstedit.cbtsteditf
 <Collection("editors")>
 Public Class StageEditorTests
 
-    Private Function Stage() As Form1
-        Dim f As Form1 = Shown(Of Form1)()
-        Return f
-    End Function
-
     <Fact>
     Public Sub StartDrawsTheDefaultStageAndReadsTheList()
-        Using f = Stage()
+        Using f = Shown(Of Form1)()
             Assert.Equal("chibitank stage editor 1.00", f.Text)
             Assert.Equal(15, f.ListBox1.Items.Count)
             Assert.Equal("2", listver)
@@ -27,7 +22,7 @@ Public Class StageEditorTests
 
     <Fact>
     Public Sub MouseDrawsFloorCeilingWaterAndWaves()
-        Using f = Stage()
+        Using f = Shown(Of Form1)()
             Mouse(f.PictureBox1, "MouseDown", 20, 100)
             Assert.Equal(100, gnd(1))
             Assert.Equal("[ 地面 1 ] : 高さ 48", f.Label1.Text)
@@ -58,7 +53,7 @@ Public Class StageEditorTests
 
     <Fact>
     Public Sub OutlineViewIsTurnedOnAndOff()
-        Using f = Stage()
+        Using f = Shown(Of Form1)()
             f.CheckBox1.Checked = True
             Assert.Equal(Color.White.ToArgb, stprev.GetPixel(8, 130).ToArgb)
             Assert.Equal(Color.Black.ToArgb, stprev.GetPixel(8, 119).ToArgb)
@@ -71,7 +66,7 @@ Public Class StageEditorTests
 
     <Fact>
     Public Sub StageColourIsChosenByDialog()
-        Using f = Stage()
+        Using f = Shown(Of Form1)()
             Answer(PickColor(Color.Red))
             f.ComboBox1.SelectedIndex = 1
             AllAnswered()
@@ -82,7 +77,7 @@ Public Class StageEditorTests
 
     <Fact>
     Public Sub OtherSettingsAreEditedByKind()
-        Using f = Stage()
+        Using f = Shown(Of Form1)()
             f.TabControl1.SelectedIndex = 1
             f.ListBox1.SelectedIndex = GetV("plaper")
             f.TBNum.Text = "300"
@@ -109,7 +104,7 @@ Public Class StageEditorTests
 
     <Fact>
     Public Sub NewAfterThePromptReturnsToTheDefaults()
-        Using f = Stage()
+        Using f = Shown(Of Form1)()
             Mouse(f.PictureBox1, "MouseDown", 20, 100)
             chmv(GetV("dgdmg")) = "50"
             Answer(Press("Cancel"))
@@ -127,7 +122,7 @@ Public Class StageEditorTests
     <Fact>
     Public Sub SaveWritesTheStageFileAndOpenReadsItBack()
         Dim p As String = TempFile(".cbs")
-        Using f = Stage()
+        Using f = Shown(Of Form1)()
             Mouse(f.PictureBox1, "MouseDown", 20, 100)
             f.RadioButton2.Checked = True
             Mouse(f.PictureBox1, "MouseDown", 40, 12)
@@ -161,7 +156,7 @@ Public Class StageEditorTests
         File.WriteAllLines(old, {"#cbtstagedata", "ver=1", "playeralpha=0105516777215", "[end]"})
         Dim mini As String = TempFile(".cbs")
         File.WriteAllLines(mini, {"#cbtstagedata", "ver=2", "stfilter=b", "gnd=" & String.Concat(Enumerable.Repeat("100", 15)), "[end]"})
-        Using f = Stage()
+        Using f = Shown(Of Form1)()
             Answer(PickFile(old), Press("Yes"))
             f.MenuOpen.PerformClick()
             AllAnswered()
@@ -178,7 +173,7 @@ Public Class StageEditorTests
     <Fact>
     Public Sub TestHandsTheStageToTheGameAndVersionRunsIt()
         Dim test As String = Path.Combine(Application.StartupPath, "stgtest.cbd")
-        Using f = Stage()
+        Using f = Shown(Of Form1)()
             f.MenuTest.PerformClick()
             Assert.False(f.Enabled)
             Assert.StartsWith("#cbtstagedata", File.ReadAllText(test))
@@ -192,7 +187,7 @@ Public Class StageEditorTests
 
     <Fact>
     Public Sub AboutTellsTheVersions()
-        Using f = Stage()
+        Using f = Shown(Of Form1)()
             Answer(Press("OK"))
             f.MenuVer.PerformClick()
             AllAnswered()
