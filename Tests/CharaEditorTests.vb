@@ -360,13 +360,8 @@ Public Class CharaEditorTests
 
     <Fact>
     Public Sub TestHandsTheCharacterToTheGameAndDeletesItAfter()
-        Dim test As String = Path.Combine(Application.StartupPath, "chtest.cbd")
         Using f = Shown(Of Form1)()
-            f.MenuTest.PerformClick()
-            Assert.False(f.Enabled)
-            Assert.StartsWith("#cbtcharadata", File.ReadAllText(test))
-            WaitFor(Function() f.Enabled)
-            Assert.False(File.Exists(test))
+            TestRunsTheGame(f, f.MenuTest, "chtest.cbd", "#cbtcharadata")
         End Using
     End Sub
 

@@ -104,6 +104,19 @@ Public Module Drive
         Loop
     End Sub
 
+    ''' <summary>
+    ''' Clicks the Test menu: the editor saves the named test file in its folder, waits disabled
+    ''' while the game runs with it, then deletes it.
+    ''' </summary>
+    Public Sub TestRunsTheGame(ByVal f As Form, ByVal menu As MenuItem, ByVal name As String, ByVal header As String)
+        Dim test As String = Path.Combine(Application.StartupPath, name)
+        menu.PerformClick()
+        Assert.False(f.Enabled)
+        Assert.StartsWith(header, File.ReadAllText(test))
+        WaitFor(Function() f.Enabled)
+        Assert.False(File.Exists(test))
+    End Sub
+
     Public Function Press(ByVal text As String) As Action(Of Form)
         Return Sub(f) Controls(f).OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
     End Function

@@ -172,13 +172,8 @@ Public Class StageEditorTests
 
     <Fact>
     Public Sub TestHandsTheStageToTheGameAndVersionRunsIt()
-        Dim test As String = Path.Combine(Application.StartupPath, "stgtest.cbd")
         Using f = Shown(Of Form1)()
-            f.MenuTest.PerformClick()
-            Assert.False(f.Enabled)
-            Assert.StartsWith("#cbtstagedata", File.ReadAllText(test))
-            WaitFor(Function() f.Enabled)
-            Assert.False(File.Exists(test))
+            TestRunsTheGame(f, f.MenuTest, "stgtest.cbd", "#cbtstagedata")
             f.MenuMainVer.PerformClick()
             Assert.False(f.Enabled)
             WaitFor(Function() f.Enabled)
