@@ -78,16 +78,7 @@ Public Class CharaEditorTests
 
     <Fact>
     Public Sub OldImageIsImportedWithAnUnusedTransparentColour()
-        Dim old As String = TempFile(".bmp")
-        Using b As New Bitmap(30, 120)
-            Using g As Graphics = Graphics.FromImage(b)
-                g.Clear(Color.Blue)
-            End Using
-            b.SetPixel(0, 0, Color.White)
-            b.SetPixel(15, 0, Color.White)
-            b.SetPixel(1, 0, Color.White)
-            b.Save(old, Imaging.ImageFormat.Bmp)
-        End Using
+        Dim old As String = Picture(30, 120, Color.Blue, Color.White, New Point(0, 0), New Point(15, 0), New Point(1, 0))
         Using f = Shown(Of Form1)()
             f.TabControl1.SelectedIndex = 1
             Answer(PickFile(old), Press("OK"), PickColor(Color.Blue), Press("OK"), PickColor(Color.Lime))
@@ -238,15 +229,8 @@ Public Class CharaEditorTests
     <Fact>
     Public Sub OpenBringsBackWhatSaveAsWrote()
         Dim p As String = TempFile(".cbb")
-        Dim pic As String = TempFile(".bmp")
         Dim magenta As Color = Color.FromArgb(255, 0, 255)
-        Using b As New Bitmap(15, 15)
-            Using g As Graphics = Graphics.FromImage(b)
-                g.Clear(Color.Red)
-            End Using
-            b.SetPixel(0, 0, magenta)
-            b.Save(pic, Imaging.ImageFormat.Bmp)
-        End Using
+        Dim pic As String = Picture(15, 15, Color.Red, magenta, New Point(0, 0))
         Using f = Shown(Of Form1)()
             Answer(Press("Yes"), PickFile(pic), PickColor(magenta))
             f.MenuNew.PerformClick()

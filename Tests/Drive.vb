@@ -16,7 +16,7 @@ End Class
 Public Class Folder
     Implements IDisposable
 
-    Public Shared ReadOnly Files() As String = {"list.cbl", "conv.cbl", "stglist.cbl", "cbtank.exe"}
+    Private Shared ReadOnly Files() As String = {"list.cbl", "conv.cbl", "stglist.cbl", "cbtank.exe"}
 
     Public Sub New()
         For Each f In Files
@@ -156,11 +156,19 @@ Public Module Drive
 
     ''' <summary>Saves a bitmap of w by h filled with c.</summary>
     Public Function Picture(ByVal w As Integer, ByVal h As Integer, ByVal c As Color) As String
+        Return Picture(w, h, c, c)
+    End Function
+
+    ''' <summary>Saves a bitmap of w by h filled with c, with the colour dot at the points given.</summary>
+    Public Function Picture(ByVal w As Integer, ByVal h As Integer, ByVal c As Color, ByVal dot As Color, ByVal ParamArray at() As Point) As String
         Dim p As String = TempFile(".bmp")
         Using b As New Bitmap(w, h)
             Using g As Graphics = Graphics.FromImage(b)
                 g.Clear(c)
             End Using
+            For Each pt In at
+                b.SetPixel(pt.X, pt.Y, dot)
+            Next
             b.Save(p, Imaging.ImageFormat.Bmp)
         End Using
         Return p
