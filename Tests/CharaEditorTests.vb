@@ -71,7 +71,7 @@ Public Class CharaEditorTests
             AllAnswered()
             Assert.Equal(Color.Red.ToArgb, ppic.GetPixel(7, 37).ToArgb)
             Assert.Equal(Color.Red.ToArgb, ppicp(2).GetPixel(7, 7).ToArgb)
-            Assert.Equal(0, ppicp(1).GetPixel(7, 7).ToArgb)
+            Assert.Equal(Color.White.ToArgb, ppicp(1).GetPixel(7, 7).ToArgb)
             WaitFor(Function() CType(f.PBPrev.Image, Bitmap).GetPixel(21, 21).ToArgb = Color.Red.ToArgb)
         End Using
     End Sub
@@ -171,6 +171,9 @@ Public Class CharaEditorTests
             Assert.Equal({True, False, True, True}, {guse(0), guse(1), guse(2), guse(5)})
 
             f.TBNum.Text = "4"
+            f.TabControl1.SelectedIndex = 0
+            f.ListBox1.SelectedIndex = GetV("life", 0)
+            f.TabControl1.SelectedIndex = 2
             Answer(Tick(7), Press("OK"))
             f.MenuTrCOne.PerformClick()
             AllAnswered()
@@ -189,6 +192,7 @@ Public Class CharaEditorTests
             Answer(Press("OK"))
             f.MenuShowSt.PerformClick()
             AllAnswered()
+            Assert.StartsWith("「 砲身の長さ 」", Said(Said.Count - 1))
             Assert.Contains("[ 0 ] - 4" & vbCrLf & "　[ 1 ] - 5" & vbCrLf & "　[ 2 ] - 9", Said(Said.Count - 1))
         End Using
     End Sub
@@ -196,6 +200,9 @@ Public Class CharaEditorTests
     <Fact>
     Public Sub NewAfterThePromptReturnsToTheDefaultsAndABlankPicture()
         Using f = Shown(Of Form1)()
+            f.TabControl1.SelectedIndex = 2
+            f.BtGun.PerformClick()
+            f.TabControl1.SelectedIndex = 0
             f.ListBox1.SelectedIndex = GetV("life", 0)
             f.TBNum.Text = "5"
             Answer(Press("No"))
@@ -207,6 +214,8 @@ Public Class CharaEditorTests
             AllAnswered()
             Assert.Equal("100", chmv(0, 0, GetV("life", 0)))
             Assert.Equal(Color.White.ToArgb, ppicp(7).GetPixel(14, 14).ToArgb)
+            Assert.False(guse(0))
+            Assert.Equal("砲塔 [ 0 ] - 無効", f.ComboBox1.Items(0))
         End Using
     End Sub
 
@@ -221,6 +230,7 @@ Public Class CharaEditorTests
         Dim lines() As String = File.ReadAllLines(p)
         Assert.Equal({"#cbtcharadata", "ver=2", "name=no_name", "bodyc=8421504", "life=100", "speed=1.5", "jumpang=270", "move=0", "picwh=015015"}, lines.Skip(0).Take(1).Concat(lines.Skip(2).Take(8)))
         Assert.StartsWith("pic=", lines(10))
+        Assert.Matches("^[q/]+$", DecPic(Mid(lines(10), 5), 30, 120))
         Assert.Equal({"*0", "use=false", "gname=gun", "length=5", "typev=002001003", "x=007007007007", "y=007007007007", "angle=0", "amin=0", "amax=0", "aspd=0", "alock=", "*1"}, lines.Skip(11).Take(13))
         Assert.Equal(10, lines.Count(Function(l) l.StartsWith("*")))
         Assert.Equal("[end]", lines.Last())

@@ -48,6 +48,9 @@ Public Class Form1
         PBPrev.Image = pbprevb
         ' ppic holds eight 15x15 frames stacked in 15-row bands; frame f starts at row f*15.
         ppic = New Bitmap(30, 120)
+        Dim g As Graphics = Graphics.FromImage(ppic)
+        g.Clear(Color.White)
+        g.Dispose()
 
         Dim i As Integer
 
@@ -298,6 +301,7 @@ Public Class Form1
             If lbi = 0 Then
 
             Else
+                seli = Math.Max(LB(1).SelectedIndex, 0)
                 If ComboBox1.Items.Count <> 0 Then
                     ComboBox1.SelectedIndex = 0
                 End If
@@ -1144,6 +1148,8 @@ PCOnPC:
                 chmv(0, j, i) = chml(0, i, 4)
                 chmv(1, j, i) = chml(1, i, 4)
             Next
+            guse(j) = False
+            ComboBox1.Items.Item(j) = "砲塔 [ " & j & " ] - 無効"
         Next
 
         Dim g As Graphics = Graphics.FromImage(ppic)
