@@ -58,6 +58,12 @@ Public Class CharaEditorTests
             f.ListBox1.SelectedIndex = GetV("bodyc", 0)
             AllAnswered()
             Assert.Equal(CStr(RGB(255, 0, 128)), chmv(0, 0, GetV("bodyc", 0)))
+
+            chml(0, GetV("speed", 0), 5) = "0.1"
+            chml(0, GetV("speed", 0), 6) = "0.4"
+            f.ListBox1.SelectedIndex = GetV("speed", 0)
+            f.TBNum.Text = "0.3"
+            Assert.Equal("0.3", chmv(0, 0, GetV("speed", 0)))
         End Using
     End Sub
 
@@ -95,6 +101,25 @@ Public Class CharaEditorTests
             AllAnswered()
             Assert.Equal("30*120の画像を指定して下さい。", Said(Said.Count - 1))
             Assert.Equal(Color.Blue.ToArgb, ppicp(0).GetPixel(2, 0).ToArgb)
+
+            ' The same picture with a palette: blue, and white at (0, 0) and (15, 0).
+            Dim palette As String = TempFile(".bmp")
+            Using b As New Bitmap(30, 120, Imaging.PixelFormat.Format8bppIndexed)
+                Dim colours As Imaging.ColorPalette = b.Palette
+                colours.Entries(0) = Color.Blue
+                colours.Entries(1) = Color.White
+                b.Palette = colours
+                Dim bits As Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, 30, 120), Imaging.ImageLockMode.WriteOnly, b.PixelFormat)
+                For i = 0 To bits.Stride * 120 - 1
+                    Runtime.InteropServices.Marshal.WriteByte(bits.Scan0, i, If(i = 0 Or i = 15, CByte(1), CByte(0)))
+                Next
+                b.UnlockBits(bits)
+                b.Save(palette, Imaging.ImageFormat.Bmp)
+            End Using
+            Answer(PickFile(palette), Press("OK"), PickColor(Color.Yellow))
+            f.BtFromBCbt.PerformClick()
+            AllAnswered()
+            Assert.Equal(Color.Yellow.ToArgb, ppicp(0).GetPixel(0, 0).ToArgb)
         End Using
     End Sub
 
@@ -325,6 +350,7 @@ Public Class CharaEditorTests
     <Fact>
     Public Sub GroupDataIsSavedWithNameAuthorAndPicture()
         Dim p As String = TempFile(".cbd")
+        Dim preview As Color
         Using f = Shown(Of Form1)()
             Answer(Sub(d)
                        Dim f3 As Form3 = CType(d, Form3)
@@ -332,11 +358,14 @@ Public Class CharaEditorTests
                        f3.TextBox2.Text = "me"
                        f3.BtFromFile.PerformClick()
                        f3.BtOK.PerformClick()
+                       f3.BtFromFile.PerformClick()
+                       preview = CType(f3.PBCS.Image, Bitmap).GetPixel(0, 0)
                        f3.Close()
-                   End Sub, PickFile(Picture(15, 15, Color.Red)), PickFile(p))
+                   End Sub, PickFile(Picture(15, 15, Color.Red)), PickFile(p), PickFile(Picture(15, 15, Color.Blue)))
             f.MenuCS.PerformClick()
             AllAnswered()
         End Using
+        Assert.Equal(Color.Blue.ToArgb, preview.ToArgb)
         Dim lines() As String = File.ReadAllLines(p)
         Assert.Equal({"#cbtgroupdata", "name=set1", "author=me", "picwh=015015"}, lines.Take(4))
         Assert.StartsWith(String.Concat(Enumerable.Repeat("qaa", 15)) & String.Concat(Enumerable.Repeat("aaa", 15)) & "/", DecPic(Mid(lines(4), 5), 30, 15))

@@ -3,7 +3,7 @@ Imports System.IO
 Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Dim nuimaxv, nuiminv, nudmaxv, nudminv As Integer
+    Dim nuimaxv, nuiminv As Integer, nudmaxv, nudminv As Double
     ''' <summary>
     ''' seli is the selected item, and lbi is the list: 0 for the body, 1 for the turrets.
     ''' </summary>
@@ -358,10 +358,8 @@ Public Class Form1
                 PnNum.Visible = True
                 TBNum.Enabled = True
                 Label1.Text = "[小数] : 範囲 ( " & chml(lbi, seli, 5) & " - " & chml(lbi, seli, 6) & " )"
-                ' The decimal bounds are held in Integer fields, so CInt rounds them half to even.
-                ' For example, 0.5 becomes 0 and 1.5 becomes 2.
-                nudminv = CInt(CDbl(chml(lbi, seli, 5)))
-                nudmaxv = CInt(CDbl(chml(lbi, seli, 6)))
+                nudminv = CDbl(chml(lbi, seli, 5))
+                nudmaxv = CDbl(chml(lbi, seli, 6))
                 TBNum.Text = chmv(lbi, gseli, seli)
             Case "str"
                 'テキストボックス 表示
@@ -438,7 +436,7 @@ Public Class Form1
         If guse(gseli) Then
             BtGun.Text = "この砲塔を無効にする(&U)"
             LB(1).Enabled = True
-            MenuTrCOne.Text = "「" + LB(1).Items(0) + "」をｺﾋﾟｰ(&O)..."
+            MenuTrCOne.Text = "「" + LB(1).Items(Math.Max(LB(1).SelectedIndex, 0)) + "」をｺﾋﾟｰ(&O)..."
             GFstPrev()
         Else
             BtGun.Text = "この砲塔を有効にする(&U)"
@@ -529,7 +527,10 @@ Public Class Form1
             If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
 
-                If (Image.FromFile(ofd.FileName).Width <> 30) Or (Image.FromFile(ofd.FileName).Height <> 120) Then
+                Dim oldpic As Image = Image.FromFile(ofd.FileName)
+                Dim oldsize As Size = oldpic.Size
+                oldpic.Dispose()
+                If (oldsize.Width <> 30) Or (oldsize.Height <> 120) Then
                     MsgBox("30*120の画像を指定して下さい。", MsgBoxStyle.Exclamation)
                     Exit Sub
                 Else
@@ -540,7 +541,10 @@ PCOnPC:
                         Exit Sub
                     Else
 
-                        ppic = Bitmap.FromFile(ofd.FileName)
+                        ' A copy, so the file is let go and a palette image can take SetPixel.
+                        oldpic = Image.FromFile(ofd.FileName)
+                        ppic = New Bitmap(oldpic)
+                        oldpic.Dispose()
 
                         For y = 0 To 119
                             ' Only the left 15 columns are searched for the chosen colour, because
@@ -680,7 +684,9 @@ PCOnPC:
         If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
             Dim g As Graphics = Graphics.FromImage(ppic)
-            g.DrawImage(Image.FromFile(ofd.FileName), 0, ppicf * 15, New Rectangle(0, 0, 15, 15), GraphicsUnit.Pixel)
+            Dim img As Image = Image.FromFile(ofd.FileName)
+            g.DrawImage(img, 0, ppicf * 15, New Rectangle(0, 0, 15, 15), GraphicsUnit.Pixel)
+            img.Dispose()
             g.Dispose()
             DrawPPicP()
 
@@ -756,6 +762,7 @@ PCOnPC:
             'このフォームの無効化
             Me.Enabled = False
             'cbtank.exeが終了したとき、このフォームを有効化する処理を入れる
+            p.SynchronizingObject = Me
             p.EnableRaisingEvents = True
             ' The form stays disabled until the game process exits and this handler runs.
             AddHandler p.Exited, New EventHandler(AddressOf shcbt_Exited)
@@ -1016,6 +1023,7 @@ PCOnPC:
         g2.DrawEllipse(rpen, 15 + x - i, 15 + y - i, i * 2, i * 2)
 
         rpen.Dispose()
+        gbrush.Dispose()
         g2.Dispose()
         PBPrev.Refresh()
 
@@ -1033,6 +1041,7 @@ PCOnPC:
             'このフォームの無効化
             Me.Enabled = False
             'cbtank.exeが終了したとき、このフォームを有効化する処理を入れる
+            p.SynchronizingObject = Me
             p.EnableRaisingEvents = True
             AddHandler p.Exited, New EventHandler(AddressOf shcbt_Exited)
         Else

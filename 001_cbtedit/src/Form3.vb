@@ -37,7 +37,9 @@ Public Class Form3
         ofd.Filter = "ﾋﾞｯﾄﾏｯﾌﾟ ﾌｧｲﾙ (*.bmp)|*.bmp|全てのﾌｧｲﾙ (*.*)|*.*"
         If ofd.ShowDialog() = DialogResult.OK Then
             Dim g As Graphics = Graphics.FromImage(cspb)
-            g.DrawImage(Image.FromFile(ofd.FileName), 0, 0, New Rectangle(0, 0, 15, 15), GraphicsUnit.Pixel)
+            Dim img As Image = Image.FromFile(ofd.FileName)
+            g.DrawImage(img, 0, 0, New Rectangle(0, 0, 15, 15), GraphicsUnit.Pixel)
+            img.Dispose()
             g.Dispose()
             PBCS.Refresh()
         End If
@@ -75,6 +77,7 @@ Public Class Form3
             ' From here on, transparent pixels read as white, so a later sample picks white rather
             ' than the loaded colour.
             cspb = setpic
+            PBCS.Image = cspb
         End If
     End Sub
 

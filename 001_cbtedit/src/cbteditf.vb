@@ -88,10 +88,11 @@ Public Module cbteditf
 
     '関数------------------------------------------
     Public Sub SaveChara(ByVal spath As String)
+        Dim stw As System.IO.StreamWriter
         Try
 
             'ファイルを開く
-            Dim stw As New System.IO.StreamWriter(spath)
+            stw = New System.IO.StreamWriter(spath)
             Dim itemi As Object = CommForm1.ListBox1.Items.Count
             Dim acc As Integer
 
@@ -190,6 +191,7 @@ Public Module cbteditf
             stw.Close()
 
         Catch e As Exception
+            If Not stw Is Nothing Then stw.Close()
             MsgBox("ｷｬﾗﾌｧｲﾙ保存時にｴﾗｰが発生しました。" & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)
         End Try
     End Sub
@@ -376,6 +378,7 @@ Public Module cbteditf
                 End Select
 
             Loop While Not instr Is Nothing
+            sw.Close()
 
             Exit Sub
         Catch e As Exception
