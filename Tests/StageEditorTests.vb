@@ -175,6 +175,8 @@ Public Class StageEditorTests
         Using f = Shown(Of Form1)()
             TestRunsTheGame(f, f.MenuTest, "stgtest.cbd", "#cbtstagedata")
             f.MenuMainVer.PerformClick()
+            ' The game's end is handled on the editor's own thread, once it takes its messages again.
+            Threading.Thread.Sleep(3000)
             Assert.False(f.Enabled)
             WaitFor(Function() f.Enabled)
         End Using

@@ -92,7 +92,7 @@ Public Class Form1
 					If ugnd(selp) < 0 Then ugnd(selp) = 0
 					If ugnd(selp) > 148 Then ugnd(selp) = 148
 
-					If (ugnd(selp) + (148 - gnd(selp))) > 145 Then ugnd(selp) = gnd(selp) + 3
+					If (ugnd(selp) + (148 - gnd(selp))) > 151 Then ugnd(selp) = gnd(selp) + 3
 
 					Label1.Text = "[ 天井 " & CStr(selp) & " ] : 高さ " & CStr(ugnd(selp))
 				Case 2
@@ -232,6 +232,7 @@ Public Class Form1
 		If File.Exists(apppath & "\cbtank.exe") Then
 			Dim shcbt As Process = Process.Start(apppath & "\cbtank.exe", "ver=")
 			Me.Enabled = False
+			shcbt.SynchronizingObject = Me
 			shcbt.EnableRaisingEvents = True
 			AddHandler shcbt.Exited, AddressOf shcbt_Exited
 		Else
@@ -265,6 +266,7 @@ Public Class Form1
 			SaveStage(apppath & "\stgtest.cbd")
 			Dim shcbt As Process = Process.Start(apppath & "\cbtank.exe", "teststg=" & apppath & "\stgtest.cbd")
 			Me.Enabled = False
+			shcbt.SynchronizingObject = Me
 			shcbt.EnableRaisingEvents = True
 			AddHandler shcbt.Exited, AddressOf shcbt_Exited
 		Else

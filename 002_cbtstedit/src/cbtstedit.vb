@@ -74,6 +74,9 @@ Module cbtstedit
             g.DrawLine(foopen, (i + 1) * 16, gnd(i) + 1, (i + 1) * 16, gnd(i + 1) + 1)
             g.DrawLine(foopen, (i + 1) * 16, ugnd(i) - 2, (i + 1) * 16, ugnd(i + 1) - 2)
         Next i
+        g.Dispose()
+        foopen.Dispose()
+        fb.Dispose()
     End Sub
     '----------------------------------------------------------
     Public Sub DrawOutLine()

@@ -3,10 +3,11 @@ Imports System.IO
 Module cbtsteditf
 
     Public Sub SaveStage(ByVal fpath As String)
+        Dim sw As StreamWriter
         Try
             Dim enbv As Integer
             Dim ntx As String
-            Dim sw As New StreamWriter(fpath)
+            sw = New StreamWriter(fpath)
             Dim gd(5), pa(3), wA(2) As String
             sw.WriteLine("#cbtstagedata")
             sw.WriteLine("ver=" & listver)
@@ -87,6 +88,7 @@ Module cbtsteditf
 
             sw.Close()
         Catch ex As Exception
+            If Not sw Is Nothing Then sw.Close()
             MsgBox("ｽﾃｰｼﾞ保存中にｴﾗｰが発生しました。" & vbCrLf & _
                    Err.Description, MsgBoxStyle.Exclamation)
         End Try
@@ -100,7 +102,7 @@ Module cbtsteditf
             Dim sr As New StreamReader(fpath)
             Dim ver As Integer
             ' Both No and Cancel leave the current stage untouched.
-            If MsgBox("現在編集中のｽﾃｰｼﾞは破棄されてしまいますが、よろしいですか？", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation) <> MsgBoxResult.Yes Then Exit Sub
+            If MsgBox("現在編集中のｽﾃｰｼﾞは破棄されてしまいますが、よろしいですか？", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation) <> MsgBoxResult.Yes Then sr.Close() : Exit Sub
             'ｸﾘｱ
             For bp = 0 To 9
                 For bv = 0 To 64
@@ -123,6 +125,7 @@ Module cbtsteditf
                         If c1 = "b" Then
                             ' The editor has already been reset when this is reached.
                             MsgBox("ﾐﾆｹﾞｰﾑ専用のｽﾃｰｼﾞは編集できません。", MsgBoxStyle.Exclamation)
+                            sr.Close()
                             Exit Sub
                         End If
                     Case "ver"
@@ -286,6 +289,7 @@ Module cbtsteditf
 
                 End Select
             Loop Until Buf Is Nothing
+            sr.Close()
         Catch ex As Exception
             MsgBox("基本ﾘｽﾄ読み取り時にｴﾗｰが発生しました。" & vbCrLf & _
                    Err.Description, MsgBoxStyle.Exclamation)
