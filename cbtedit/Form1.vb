@@ -35,7 +35,7 @@ Public Class Form1
     End Sub
 
     Private Sub MenuVer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuVer.Click
-        MsgBox("chibitank chara editor 2.01" & vbCrLf & _
+        MsgBox("chibitank chara editor " & ver & vbCrLf & _
             "Copyright(c) 2004 Talvizo Zalmelia" & vbCrLf & vbCrLf & _
             "cbtchedlist ver : " & listver, MsgBoxStyle.Information)
     End Sub
@@ -96,7 +96,7 @@ Public Class Form1
         Label1.Text = ""
 
         'メニューコマンドのバージョン情報用のデータを書く
-        CommForm1.Text = "chibitank chara editor 2.01"
+        CommForm1.Text = "chibitank chara editor " & ver
 
 
     End Sub
@@ -521,7 +521,7 @@ Public Class Form1
         Try
 
             '開くファイルの種類を設定
-            ofd.Filter = "ﾋﾞｯﾄﾏｯﾌﾟ ﾌｧｲﾙ (*.bmp)|*.bmp|全てのﾌｧｲﾙ (*.*)|*.*"
+            ofd.Filter = FILTER_BMP & "|" & FILTER_ALL
 
 
             If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -679,7 +679,7 @@ PCOnPC:
         Dim ofd As New OpenFileDialog
 
         '開くファイルの種類を設定
-        ofd.Filter = "ﾋﾞｯﾄﾏｯﾌﾟ ﾌｧｲﾙ (*.bmp)|*.bmp|全てのﾌｧｲﾙ (*.*)|*.*"
+        ofd.Filter = FILTER_BMP & "|" & FILTER_ALL
 
         If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
@@ -798,7 +798,7 @@ PCOnPC:
     Private Sub MenuSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSaveAs.Click
         Dim sfd As New SaveFileDialog
 
-        sfd.Filter = "chibitank ｷｬﾗﾌｧｲﾙ (*.cbb)|*.cbb|全てのﾌｧｲﾙ (*.*)|*.*"
+        sfd.Filter = FILTER_CBB & "|" & FILTER_ALL
         sfd.DefaultExt = "cbb"
         sfd.OverwritePrompt = True
 
@@ -816,7 +816,7 @@ PCOnPC:
         CBList.Items.Clear()
 
         'keywd というリストを探す
-        For mkli = 0 To 64
+        For mkli = 0 To LIST_MAX
             ' The first entry of strlist whose start equals keywd wins, and only entries 0 to 64
             ' are searched.
             If keywd = Mid$(strlist(mkli), 1, keywd.Length) Then
@@ -825,7 +825,7 @@ PCOnPC:
         Next
 
         '見つからなかった場合はリストを出さない
-        If mkli - 1 = 64 Then
+        If mkli - 1 = LIST_MAX Then
             mkli = -1
             Exit Sub
         End If
@@ -867,7 +867,7 @@ PCOnPC:
         Dim ofd As New OpenFileDialog
 
         '開くファイルの種類を設定
-        ofd.Filter = "chibitank ｷｬﾗﾌｧｲﾙ (*.cbb)|*.cbb|全てのﾌｧｲﾙ (*.*)|*.*"
+        ofd.Filter = FILTER_CBB & "|" & FILTER_ALL
 
         If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
             LoadChara(ofd.FileName)
@@ -937,7 +937,7 @@ PCOnPC:
 
         For i = 0 To 9
             If gcopy(i) Then
-                For j = 0 To 64
+                For j = 0 To LIST_MAX
                     ' Every one of the 65 settings is copied, and each target turret is marked as
                     ' enabled.
                     chmv(lbi, i, j) = chmv(lbi, gseli, j)
@@ -1080,7 +1080,7 @@ PCOnPC:
             Exit Sub
         End If
         Dim sfd As New SaveFileDialog
-        sfd.Filter = "ｷｬﾗ応募用ﾌｧｲﾙ (*.cbe)|*.cbe|全てのﾌｧｲﾙ (*.*)|*.*"
+        sfd.Filter = FILTER_CBE & "|" & FILTER_ALL
         sfd.OverwritePrompt = True
 
         If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -1153,7 +1153,7 @@ PCOnPC:
 
         ' Resets all ten turrets in both lists, settings 0 to 64, to their defaults in column 4.
         For j = 0 To 9
-            For i = 0 To 64
+            For i = 0 To LIST_MAX
                 chmv(0, j, i) = chml(0, i, 4)
                 chmv(1, j, i) = chml(1, i, 4)
             Next

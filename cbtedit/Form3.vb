@@ -34,7 +34,7 @@ Public Class Form3
 
     Private Sub BtFromFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtFromFile.Click
         Dim ofd As New OpenFileDialog()
-        ofd.Filter = "ﾋﾞｯﾄﾏｯﾌﾟ ﾌｧｲﾙ (*.bmp)|*.bmp|全てのﾌｧｲﾙ (*.*)|*.*"
+        ofd.Filter = FILTER_BMP & "|" & FILTER_ALL
         If ofd.ShowDialog() = DialogResult.OK Then
             Dim g As Graphics = Graphics.FromImage(cspb)
             Dim img As Image = Image.FromFile(ofd.FileName)
@@ -47,7 +47,7 @@ Public Class Form3
 
     Private Sub BtOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtOK.Click
         Dim sfd As New SaveFileDialog()
-        sfd.Filter = "chibitank ﾃﾞｰﾀﾌｧｲﾙ (*.cbd)|*.cbd"
+        sfd.Filter = FILTER_CBD
         sfd.OverwritePrompt = True
         sfd.DefaultExt = "cbd"
         If sfd.ShowDialog() = DialogResult.OK Then

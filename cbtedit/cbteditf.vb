@@ -29,10 +29,10 @@ Public Module cbteditf
     ''' chml is indexed [list 0 base/1 turret, item 0 to 64, field 0 to 16]; chmv is indexed [list,
     ''' turret 0 to 9, item].
     ''' </summary>
-    Public chml(1, 64, 16) As String
+    Public chml(1, LIST_MAX, 16) As String
 
     '砲塔別値用{基本/追加,砲塔0～9,項目の数}
-    Public chmv(1, 9, 64) As String
+    Public chmv(1, 9, LIST_MAX) As String
     Public strlist(LIST_MAX) As String
 
     '********************************
@@ -207,7 +207,7 @@ Public Module cbteditf
 
             ' Values that the file doesn't name keep the list defaults, as after File > New.
             For gi = 0 To 9
-                For acc = 0 To 64
+                For acc = 0 To LIST_MAX
                     chmv(0, gi, acc) = chml(0, acc, 4)
                     chmv(1, gi, acc) = chml(1, acc, 4)
                 Next

@@ -15,7 +15,7 @@ Public Class Form1
 		End If
 	End Sub
 
-	Dim edmode As Integer = 0
+	Dim edmode As Integer = OPTION_GND
 	Dim outline As Boolean = False
 	Private lbi As Integer
 
@@ -45,7 +45,7 @@ Public Class Form1
 		Next
 
 		' グラフィック作成
-		stprev = New Bitmap(239, 148)
+		stprev = New Bitmap(SCRW, SCRH)
 
 		' 239 x 148 is the client area of the 241 x 150 box inside its 1-pixel border.
 		PictureBox1.Image = stprev
@@ -53,7 +53,7 @@ Public Class Form1
 		' マップを初期化
 		ResetMap()
 
-		Me.Text = "chibitank stage editor 1.00"
+		Me.Text = "chibitank stage editor " & ver
 	End Sub
 
 	Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
@@ -64,7 +64,7 @@ Public Class Form1
 			Dim selp As Integer = e.X \ 16
 
 			Select Case edmode
-				Case 0
+				Case OPTION_GND
 					If selp < 0 Then selp = 0
 					If selp > 14 Then selp = 14
 
@@ -72,32 +72,32 @@ Public Class Form1
 					If gnd(selp) < 0 Then gnd(selp) = 0
 					' Any y past the bottom becomes 168, the hole marker tested below; 148
 					' itself is still height 0.
-					If gnd(selp) > 148 Then gnd(selp) = 168
+					If gnd(selp) > SCRH Then gnd(selp) = 168
 
 					' Keeps gnd at or below ugnd - 3. Example: ugnd 40 and a drag to y 30 give
 					' 148 - 30 + 40 = 158 > 151, so gnd becomes 37. A hole (168) never trips
 					' this, since ugnd is at most 148.
-					If (148 - gnd(selp) + ugnd(selp)) > 151 Then gnd(selp) = ugnd(selp) - 3
+					If (SCRH - gnd(selp) + ugnd(selp)) > 151 Then gnd(selp) = ugnd(selp) - 3
 
 					If gnd(selp) = 168 Then
 						Label1.Text = "[ 地面 " & CStr(selp) & " ] : 穴"
 					Else
-						Label1.Text = "[ 地面 " & CStr(selp) & " ] : 高さ " & CStr(148 - gnd(selp))
+						Label1.Text = "[ 地面 " & CStr(selp) & " ] : 高さ " & CStr(SCRH - gnd(selp))
 					End If
-				Case 1
+				Case OPTION_UGND
 					If selp < 0 Then selp = 0
 					If selp > 14 Then selp = 14
 
 					ugnd(selp) = e.Y
 					If ugnd(selp) < 0 Then ugnd(selp) = 0
-					If ugnd(selp) > 148 Then ugnd(selp) = 148
+					If ugnd(selp) > SCRH Then ugnd(selp) = SCRH
 
-					If (ugnd(selp) + (148 - gnd(selp))) > 151 Then ugnd(selp) = gnd(selp) + 3
+					If (ugnd(selp) + (SCRH - gnd(selp))) > 151 Then ugnd(selp) = gnd(selp) + 3
 
 					Label1.Text = "[ 天井 " & CStr(selp) & " ] : 高さ " & CStr(ugnd(selp))
-				Case 2
+				Case OPTION_WTL
 					map.wtl = e.Y
-				Case 3
+				Case OPTION_WTH
 					' Distance from the water level, so dragging above or below it gives the
 					' same width.
 					map.wvh = Math.Abs(map.wtl - e.Y)
@@ -150,7 +150,7 @@ Public Class Form1
 	End Sub
 
 	Private Sub MenuVer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuVer.Click
-		MsgBox("chibitank stage editor ver 1.00" & ControlChars.CrLf & _
+		MsgBox("chibitank stage editor ver " & ver & ControlChars.CrLf & _
 				"Copyright(c) 2004 Talvizo Zalmelia" & ControlChars.CrLf & ControlChars.CrLf & _
 				"cbtstgedlist ver : " & listver, MsgBoxStyle.Information)
 	End Sub
@@ -205,7 +205,7 @@ Public Class Form1
 	Private Sub MenuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuOpen.Click
 		Dim od As New OpenFileDialog
 
-		od.Filter = "chibitank ｽﾃｰｼﾞﾌｧｲﾙ (*.cbs)|*.cbs|全てのﾌｧｲﾙ (*.*)|*.*"
+		od.Filter = FILTER_CBS & "|" & FILTER_ALL
 
 		If od.ShowDialog = DialogResult.OK Then
 			LoadStage(od.FileName)
@@ -217,7 +217,7 @@ Public Class Form1
 		Dim sd As New SaveFileDialog
 
 		sd.DefaultExt = ".cbs"
-		sd.Filter = "chibitank ｽﾃｰｼﾞﾌｧｲﾙ (*.cbs)|*.cbs|全てのﾌｧｲﾙ (*.*)|*.*"
+		sd.Filter = FILTER_CBS & "|" & FILTER_ALL
 		sd.OverwritePrompt = True
 
 		If sd.ShowDialog = DialogResult.OK Then
@@ -426,7 +426,7 @@ Public Class Form1
 		' Each strlist entry starts with a keyword prefix and has an item count in field 2,
 		' then value/label pairs: item n has its value in field 2n+1 and its label in field
 		' 2n+2. mkli is a field so the matching index outlives this method.
-		For mkli = 0 To 64
+		For mkli = 0 To LIST_MAX
 			If keywd = Mid(strlist(mkli), 1, keywd.Length) Then
 				Dim clcc As Integer
 
@@ -571,7 +571,7 @@ Public Class Form1
 			Dim sel, row As Integer
 
 			For row = 0 To 9
-				For sel = 0 To 64
+				For sel = 0 To LIST_MAX
 					chmv(sel) = chml(sel, 4)
 					chmv(sel) = chml(sel, 4)
 				Next

@@ -36,11 +36,11 @@ Module cbtstedit
         Dim g As Graphics = Graphics.FromImage(stprev)
         Dim foopen As Pen = New Pen(map.bgc)
         Dim fb As SolidBrush = New SolidBrush(map.bgc)
-        g.FillRectangle(fb, New Rectangle(0, 0, 239, 148))
+        g.FillRectangle(fb, New Rectangle(0, 0, SCRW, SCRH))
         fb.Color = map.wtc
         ' Water fills from the wave crest down to the bottom. With the defaults 74 and 15 it
         ' starts at y=59, and the lines fall at 59, 74 and 89.
-        g.FillRectangle(fb, New Rectangle(0, map.wtl - map.wvh, 239, 148 - (map.wtl - map.wvh)))
+        g.FillRectangle(fb, New Rectangle(0, map.wtl - map.wvh, SCRW, SCRH - (map.wtl - map.wvh)))
         foopen.Color = map.wtbc
         g.DrawLine(foopen, 0, map.wtl, SCRW, map.wtl)
         g.DrawLine(foopen, 0, map.wtl + map.wvh, SCRW, map.wtl + map.wvh)

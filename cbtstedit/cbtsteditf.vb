@@ -13,7 +13,7 @@ Module cbtsteditf
             sw.WriteLine("ver=" & listver)
             enbv = 0
             ' Rows are read until the first one with an empty type, and at most 64 rows are read.
-            Do Until chml(enbv, 0) = "" Or enbv = 64
+            Do Until chml(enbv, 0) = "" Or enbv = LIST_MAX
                 If chml(enbv, 0) <> "---" Then
                     Select Case chml(enbv, 2)
                         Case "dgonoff"
@@ -70,13 +70,13 @@ Module cbtsteditf
             sw.WriteLine("wtbordercolor=" & RGB(map.wtbc.R, map.wtbc.G, map.wtbc.B))
             ' Heights are stored counted from 148 and flipped back on load, so a water line of 100
             ' is written as 48.
-            sw.WriteLine("wtline=" & (148 - map.wtl))
+            sw.WriteLine("wtline=" & (SCRH - map.wtl))
             sw.WriteLine("waveh=" & map.wvh)
             ntx = ""
             For enbv = 0 To 14
                 ' Fifteen fixed three-character columns that LoadStage cuts at 1 + 3 * index. A
                 ' value outside -99 to 999 makes a wider column and shifts every column after it.
-                ntx &= Plus0(148 - gnd(enbv), 3)
+                ntx &= Plus0(SCRH - gnd(enbv), 3)
             Next
             sw.WriteLine("gnd=" & ntx)
             ntx = ""
@@ -105,7 +105,7 @@ Module cbtsteditf
             If MsgBox("現在編集中のｽﾃｰｼﾞは破棄されてしまいますが、よろしいですか？", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation) <> MsgBoxResult.Yes Then sr.Close() : Exit Sub
             'ｸﾘｱ
             For bp = 0 To 9
-                For bv = 0 To 64
+                For bv = 0 To LIST_MAX
                     ' Column 4 of each list row holds the default value.
                     chmv(bv) = chml(bv, 4)
                     chmv(bv) = chml(bv, 4)
@@ -155,14 +155,14 @@ Module cbtsteditf
                         map.wtbc = hkc
                     Case "gnd"
                         For bv = 0 To 14
-                            gnd(bv) = 148 - CInt(Mid(c1, 1 + 3 * bv, 3))
+                            gnd(bv) = SCRH - CInt(Mid(c1, 1 + 3 * bv, 3))
                         Next
                     Case "roof"
                         For bv = 0 To 14
                             ugnd(bv) = CInt(Mid(c1, 1 + 3 * bv, 3))
                         Next
                     Case "wtline"
-                        map.wtl = 148 - CInt(c1)
+                        map.wtl = SCRH - CInt(c1)
                     Case "waveh"
                         map.wvh = CInt(c1)
                     Case "windrange"
@@ -187,7 +187,7 @@ Module cbtsteditf
                         ' Everything after the first five characters is the colour.
                         chmv(GetV("plac")) = LoadColor(Right(c1, c1.Length - 5))
                     Case Else
-                        For bv = 0 To 64
+                        For bv = 0 To LIST_MAX
                             If c0 = chml(bv, 2) Then
                                 Select Case chml(bv, 0)
                                     Case "clr"
@@ -401,7 +401,7 @@ Module cbtsteditf
     ''' </summary>
     Public Function GetV(ByVal keywd As String) As Integer
         Dim cnt As Integer
-        For cnt = 0 To 64
+        For cnt = 0 To LIST_MAX
             If keywd = chml(cnt, 2) Then Return cnt
         Next
         Return -1
