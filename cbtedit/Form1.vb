@@ -811,7 +811,7 @@ PCOnPC:
 
     Private Sub MakeList(ByVal keywd As String)
 
-        Dim i, gid As Integer
+        Dim i, itemcnt As Integer
 
         CBList.Items.Clear()
 
@@ -832,11 +832,11 @@ PCOnPC:
 
         ' Field 2 holds the pair count. Pair i has its stored value in field 2i+1 and its shown
         ' text in field 2i+2; for example, i=1 uses fields 3 and 4.
-        gid = CInt(GetDiv(strlist(mkli), 2))
+        itemcnt = CInt(GetDiv(strlist(mkli), 2))
 
 
         'div を回してリストボックスのアイテム追加
-        For i = 1 To gid
+        For i = 1 To itemcnt
             CBList.Items.Add(GetDiv(strlist(mkli), 2 + i * 2))
 
             '現在の所の選択したやつを見つけたらデフォにする

@@ -286,7 +286,7 @@ Public Module cbteditf
     Public Sub LoadList(ByVal fpath As String)
 
         Try
-            Dim sw As New System.IO.StreamReader(fpath, System.Text.Encoding.Default)
+            Dim sr As New System.IO.StreamReader(fpath, System.Text.Encoding.Default)
 
             Dim mode As Integer = 0
             Dim instr As String
@@ -299,7 +299,7 @@ Public Module cbteditf
             LB(1).Items.Clear()
 
             'ヘッダー部読み込み
-            instr = sw.ReadLine
+            instr = sr.ReadLine
             ' listver is set only when the first line starts with "#cbtchedlist_ver"; otherwise it
             ' keeps its previous value.
             If GetDiv(instr, 1) = "#cbtchedlist_ver" Then
@@ -308,7 +308,7 @@ Public Module cbteditf
 
             '不要部分読み込み
             Do
-                instr = sw.ReadLine
+                instr = sr.ReadLine
                 indiv = GetDiv(instr, 1)
 
                 Select Case mode
@@ -378,7 +378,7 @@ Public Module cbteditf
                 End Select
 
             Loop While Not instr Is Nothing
-            sw.Close()
+            sr.Close()
 
             Exit Sub
         Catch e As Exception
@@ -391,13 +391,13 @@ Public Module cbteditf
     'ﾘｽﾄﾌｧｲﾙの読み取り
     Public Sub LoadConv(ByVal fpath As String)
         Try
-            Dim sw As New System.IO.StreamReader(fpath)
+            Dim sr As New System.IO.StreamReader(fpath)
             Dim indiv As String
             Dim acc As Integer = 0
 
             '不要部分読み込み
             Do
-                indiv = sw.ReadLine()
+                indiv = sr.ReadLine()
 
                 ' At most LIST_MAX + 1 = 65 pairs are kept, in conv(0) to conv(64). Only lines
                 ' that contain "/" and don't start with "#" count; field 1 is the old name and
@@ -412,7 +412,7 @@ Public Module cbteditf
                 End If
 
             Loop While Not indiv Is Nothing
-            sw.Close()
+            sr.Close()
         Catch e As Exception
             ' After the message, End stops the whole application.
             MsgBox("互換ﾘｽﾄ読み取り時にｴﾗｰが発生しました。" & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)

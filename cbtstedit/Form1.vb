@@ -428,13 +428,13 @@ Public Class Form1
 		' 2n+2. mkli is a field so the matching index outlives this method.
 		For mkli = 0 To LIST_MAX
 			If keywd = Mid(strlist(mkli), 1, keywd.Length) Then
-				Dim clcc As Integer
+				Dim itemcnt As Integer
 
-				clcc = CInt(GetDiv(strlist(mkli), 2))
+				itemcnt = CInt(GetDiv(strlist(mkli), 2))
 
 				Dim sel As Integer
 
-				For sel = 1 To clcc
+				For sel = 1 To itemcnt
 					CBList.Items.Add(GetDiv(strlist(mkli), 2 + sel * 2))
 					If chmv(seli) = GetDiv(strlist(mkli), 2 + sel * 2 - 1) Then
 						' On a DropDownList, setting Text selects the matching item and raises

@@ -34,28 +34,28 @@ Module cbtstedit
     '----------------------------------------------------------
     Public Sub ClsWBc()
         Dim g As Graphics = Graphics.FromImage(stprev)
-        Dim foopen As Pen = New Pen(map.bgc)
+        Dim lpen As Pen = New Pen(map.bgc)
         Dim fb As SolidBrush = New SolidBrush(map.bgc)
         g.FillRectangle(fb, New Rectangle(0, 0, SCRW, SCRH))
         fb.Color = map.wtc
         ' Water fills from the wave crest down to the bottom. With the defaults 74 and 15 it
         ' starts at y=59, and the lines fall at 59, 74 and 89.
         g.FillRectangle(fb, New Rectangle(0, map.wtl - map.wvh, SCRW, SCRH - (map.wtl - map.wvh)))
-        foopen.Color = map.wtbc
-        g.DrawLine(foopen, 0, map.wtl, SCRW, map.wtl)
-        g.DrawLine(foopen, 0, map.wtl + map.wvh, SCRW, map.wtl + map.wvh)
-        g.DrawLine(foopen, 0, map.wtl - map.wvh, SCRW, map.wtl - map.wvh)
+        lpen.Color = map.wtbc
+        g.DrawLine(lpen, 0, map.wtl, SCRW, map.wtl)
+        g.DrawLine(lpen, 0, map.wtl + map.wvh, SCRW, map.wtl + map.wvh)
+        g.DrawLine(lpen, 0, map.wtl - map.wvh, SCRW, map.wtl - map.wvh)
         g.Dispose()
-        foopen.Dispose()
+        lpen.Dispose()
         fb.Dispose()
     End Sub
     '----------------------------------------------------------
     Public Sub ClsWGnd()
         Dim g As Graphics = Graphics.FromImage(stprev)
         Dim i As Integer
-        Dim foopen As Pen = New Pen(Color.White)
+        Dim lpen As Pen = New Pen(Color.White)
         Dim fb As SolidBrush = New SolidBrush(Color.White)
-        foopen.Color = map.gndc
+        lpen.Color = map.gndc
         fb.Color = map.gndc
         For i = 0 To 14
             ' Ground fills from just below its height down to the bottom edge, and ceiling from
@@ -63,44 +63,44 @@ Module cbtstedit
             g.FillRectangle(fb, i * 16, gnd(i) + 1, 16, SCRH - gnd(i) - 1)
             g.FillRectangle(fb, i * 16, 0, 16, ugnd(i) - 2)
         Next i
-        foopen.Color = map.gndbc
+        lpen.Color = map.gndbc
         For i = 0 To 14
-            g.DrawLine(foopen, (i) * 16, gnd(i) + 1, (i + 1) * 16, gnd(i) + 1)
-            g.DrawLine(foopen, (i) * 16, ugnd(i) - 2, (i + 1) * 16, ugnd(i) - 2)
+            g.DrawLine(lpen, (i) * 16, gnd(i) + 1, (i + 1) * 16, gnd(i) + 1)
+            g.DrawLine(lpen, (i) * 16, ugnd(i) - 2, (i + 1) * 16, ugnd(i) - 2)
         Next i
         ' Only 14 column boundaries exist, so this stops at 13 to keep gnd(i + 1) within the
         ' array.
         For i = 0 To 13
-            g.DrawLine(foopen, (i + 1) * 16, gnd(i) + 1, (i + 1) * 16, gnd(i + 1) + 1)
-            g.DrawLine(foopen, (i + 1) * 16, ugnd(i) - 2, (i + 1) * 16, ugnd(i + 1) - 2)
+            g.DrawLine(lpen, (i + 1) * 16, gnd(i) + 1, (i + 1) * 16, gnd(i + 1) + 1)
+            g.DrawLine(lpen, (i + 1) * 16, ugnd(i) - 2, (i + 1) * 16, ugnd(i + 1) - 2)
         Next i
         g.Dispose()
-        foopen.Dispose()
+        lpen.Dispose()
         fb.Dispose()
     End Sub
     '----------------------------------------------------------
     Public Sub DrawOutLine()
         Dim g As Graphics = Graphics.FromImage(stprev)
         Dim i As Integer
-        Dim foopen As Pen = New Pen(Color.White)
+        Dim lpen As Pen = New Pen(Color.White)
         Dim fb As SolidBrush = New SolidBrush(Color.White)
         g.FillRectangle(fb, New Rectangle(0, 0, SCRW, SCRH))
-        foopen.Color = Color.Black
+        lpen.Color = Color.Black
         For i = 0 To 14
-            g.DrawLine(foopen, (i) * 16, gnd(i) + 1, (i + 1) * 16, gnd(i) + 1)
-            g.DrawLine(foopen, (i) * 16, ugnd(i) - 2, (i + 1) * 16, ugnd(i) - 2)
+            g.DrawLine(lpen, (i) * 16, gnd(i) + 1, (i + 1) * 16, gnd(i) + 1)
+            g.DrawLine(lpen, (i) * 16, ugnd(i) - 2, (i + 1) * 16, ugnd(i) - 2)
         Next i
         For i = 0 To 13
-            g.DrawLine(foopen, (i + 1) * 16, gnd(i) + 1, (i + 1) * 16, gnd(i + 1) + 1)
-            g.DrawLine(foopen, (i + 1) * 16, ugnd(i) - 2, (i + 1) * 16, ugnd(i + 1) - 2)
+            g.DrawLine(lpen, (i + 1) * 16, gnd(i) + 1, (i + 1) * 16, gnd(i + 1) + 1)
+            g.DrawLine(lpen, (i + 1) * 16, ugnd(i) - 2, (i + 1) * 16, ugnd(i + 1) - 2)
         Next i
-        foopen.Color = Color.Blue
-        g.DrawLine(foopen, 0, map.wtl, SCRW, map.wtl)
-        foopen.Color = Color.SkyBlue
-        g.DrawLine(foopen, 0, map.wtl + map.wvh, SCRW, map.wtl + map.wvh)
-        g.DrawLine(foopen, 0, map.wtl - map.wvh, SCRW, map.wtl - map.wvh)
+        lpen.Color = Color.Blue
+        g.DrawLine(lpen, 0, map.wtl, SCRW, map.wtl)
+        lpen.Color = Color.SkyBlue
+        g.DrawLine(lpen, 0, map.wtl + map.wvh, SCRW, map.wtl + map.wvh)
+        g.DrawLine(lpen, 0, map.wtl - map.wvh, SCRW, map.wtl - map.wvh)
         g.Dispose()
-        foopen.Dispose()
+        lpen.Dispose()
         fb.Dispose()
     End Sub
     '----------------------------------------------------------

@@ -220,8 +220,8 @@ Module cbtsteditf
             Dim sr As New StreamReader(fpath, System.Text.Encoding.Default)
             Dim Buf, indata As String
             Dim bp, bv As Integer
-            Dim toproop As Integer
-            toproop = 0
+            Dim mode As Integer
+            mode = 0
             cnt = 0
             CommForm1.ListBox1.Items.Clear()
             Buf = sr.ReadLine
@@ -231,7 +231,7 @@ Module cbtsteditf
             Do
                 Buf = sr.ReadLine
                 indata = GetDiv(Buf, 1)
-                Select Case toproop
+                Select Case mode
                     Case 0
 
                         With indata
@@ -270,7 +270,7 @@ Module cbtsteditf
                                         chmv(cnt) = chml(cnt, 4)
                                     Next
                                 Case "lsa"
-                                    toproop = 1
+                                    mode = 1
                                     cnt = 0
                                     Continue Do
                                 Case Else
