@@ -9,7 +9,6 @@ Public Class Form1
     ''' </summary>
     Dim seli As Integer = 0, lbi As Integer
     Dim pbnumb, pbprevb As Bitmap
-    Dim gnum As Integer = 0
     Dim GetTrpCMode As Boolean = False
     ''' <summary>
     ''' mkli is the strlist index of the current choice list, or -1 when none was found.
@@ -245,13 +244,13 @@ Public Class Form1
                     End If
 
                 Case "nud"
-                    If CDbl((e.X * (nudmaxv - nudminv) / PBNum.Width) + nudminv) < nudminv Then
+                    If (e.X * (nudmaxv - nudminv) / PBNum.Width) + nudminv < nudminv Then
                         TBNum.Text = nudminv
-                    ElseIf CDbl((e.X * (nudmaxv - nudminv) / PBNum.Width) + nudminv) > nudmaxv Then
+                    ElseIf (e.X * (nudmaxv - nudminv) / PBNum.Width) + nudminv > nudmaxv Then
                         TBNum.Text = nudmaxv
                     Else
                         ' Decimal values set by dragging are rounded to 2 places.
-                        TBNum.Text = CDbl(Math.Round(CDbl((e.X * (nudmaxv - nudminv) / PBNum.Width) + nudminv), 2))
+                        TBNum.Text = Math.Round((e.X * (nudmaxv - nudminv) / PBNum.Width) + nudminv, 2)
                     End If
             End Select
         End If
@@ -928,7 +927,7 @@ PCOnPC:
 
         ' Left$ with length minus 1 drops the last character of the menu text for the dialog
         ' title.
-        f2.Text = "砲塔[" & gseli.ToString & "]の" & Microsoft.VisualBasic.Left$(MenuTrCAll.Text, CommForm1.MenuTrCAll.Text.Length - 4 + 3)
+        f2.Text = "砲塔[" & gseli.ToString & "]の" & Microsoft.VisualBasic.Left$(MenuTrCAll.Text, CommForm1.MenuTrCAll.Text.Length - 1)
 
         'フォームの表示
         f2.ShowDialog(Me)
@@ -966,7 +965,7 @@ PCOnPC:
             gcopy(i) = False
         Next
 
-        f2.Text = "砲塔[" & gseli.ToString & "]の" & Microsoft.VisualBasic.Left$(MenuTrCOne.Text, CommForm1.MenuTrCOne.Text.Length - 4 + 3)
+        f2.Text = "砲塔[" & gseli.ToString & "]の" & Microsoft.VisualBasic.Left$(MenuTrCOne.Text, CommForm1.MenuTrCOne.Text.Length - 1)
 
         'フォームの表示
         f2.ShowDialog(Me)

@@ -93,7 +93,7 @@ Public Module cbteditf
 
             'ファイルを開く
             stw = New System.IO.StreamWriter(spath)
-            Dim itemi As Object = CommForm1.ListBox1.Items.Count
+            Dim itemi As Integer = CommForm1.ListBox1.Items.Count
             Dim acc As Integer
 
             Dim ppic2 As New Bitmap(30, 120)
@@ -467,12 +467,10 @@ Public Module cbteditf
     '@を改行に変換
     Public Function SetCP3(ByVal beftx As String) As String
 
-        Dim tmplong As Integer
         Dim rettx As String
         Dim flmm As Integer
 
-        tmplong = Len(beftx)
-        For flmm = 1 To tmplong
+        For flmm = 1 To Len(beftx)
             If Mid(beftx, flmm, 1) = "@" Then
                 rettx = rettx & vbCrLf
             Else
@@ -822,12 +820,11 @@ Public Module cbteditf
     Public Sub SetGUse(ByVal gidx As Integer)
         'use.(ﾁｪｯｸ)
 
-        Const t As Boolean = True
         Select Case guse(gidx)
             Case False
                 CommForm1.ComboBox1.Items(gidx) = "砲塔[" & gidx.ToString & "] - 無効"
                 CommForm1.BtGun.Text = "この砲塔を有効にする(&U)"
-            Case t
+            Case True
                 CommForm1.ComboBox1.Items(gidx) = "砲塔[" & gidx.ToString & "] - 有効"
                 CommForm1.BtGun.Text = "この砲塔を無効にする(&U)"
         End Select

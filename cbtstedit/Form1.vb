@@ -123,13 +123,9 @@ Public Class Form1
 	End Sub
 
 	Private Sub ob_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-		Dim sel As Integer
-
 		' The mode is the last digit of the button name minus one, so RadioButton1 to 4 give
-		' Case 0 to 3 in PictureBox1_MouseMove; renaming the buttons changes the mode.
-		sel = CInt(Strings.Right(CType(sender, RadioButton).Name, 1)) - 1
-
-		edmode = sel
+		' OPTION_GND to OPTION_WTH in PictureBox1_MouseMove; renaming the buttons changes the mode.
+		edmode = CInt(Strings.Right(CType(sender, RadioButton).Name, 1)) - 1
 	End Sub
 
 	Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
@@ -568,13 +564,10 @@ Public Class Form1
 
 			' Only Yes discards; No and Cancel keep the stage. Every value goes back to its
 			' default from column 4.
-			Dim sel, row As Integer
+			Dim sel As Integer
 
-			For row = 0 To 9
-				For sel = 0 To LIST_MAX
-					chmv(sel) = chml(sel, 4)
-					chmv(sel) = chml(sel, 4)
-				Next
+			For sel = 0 To LIST_MAX
+				chmv(sel) = chml(sel, 4)
 			Next
 
 			ResetMap()

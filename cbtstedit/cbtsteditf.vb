@@ -97,19 +97,16 @@ Module cbtsteditf
     Public Sub LoadStage(ByVal fpath As String)
         Try
             Dim s, c0, c1 As String
-            Dim bp, bv As Integer
+            Dim bv As Integer
             Dim hkc As Color
             Dim sr As New StreamReader(fpath)
             Dim ver As Integer
             ' Both No and Cancel leave the current stage untouched.
             If MsgBox("現在編集中のｽﾃｰｼﾞは破棄されてしまいますが、よろしいですか？", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation) <> MsgBoxResult.Yes Then sr.Close() : Exit Sub
             'ｸﾘｱ
-            For bp = 0 To 9
-                For bv = 0 To LIST_MAX
-                    ' Column 4 of each list row holds the default value.
-                    chmv(bv) = chml(bv, 4)
-                    chmv(bv) = chml(bv, 4)
-                Next
+            For bv = 0 To LIST_MAX
+                ' Column 4 of each list row holds the default value.
+                chmv(bv) = chml(bv, 4)
             Next
             ResetMap()
             CommForm1.TabControl1.SelectedIndex = 0
@@ -219,7 +216,7 @@ Module cbtsteditf
             Dim cnt As Integer
             Dim sr As New StreamReader(fpath, System.Text.Encoding.Default)
             Dim Buf, indata As String
-            Dim bp, bv As Integer
+            Dim bv As Integer
             Dim mode As Integer
             mode = 0
             cnt = 0
@@ -248,9 +245,7 @@ Module cbtsteditf
                                         chml(cnt, bv - 1) = GetDiv(Buf, bv)
                                     Next bv
                                     CommForm1.ListBox1.Items.Add(chml(cnt, 1))
-                                    For bp = 0 To 9
-                                        chmv(cnt) = chml(cnt, 4)
-                                    Next
+                                    chmv(cnt) = chml(cnt, 4)
                                 ' Numeric rows carry seven fields, "lst" rows carry six, and the
                                 ' rest carry five.
                                 Case "nui", "nud", "ang", "crd"
@@ -258,17 +253,13 @@ Module cbtsteditf
                                         chml(cnt, bv - 1) = GetDiv(Buf, bv)
                                     Next bv
                                     CommForm1.ListBox1.Items.Add(chml(cnt, 1))
-                                    For bp = 0 To 9
-                                        chmv(cnt) = chml(cnt, 4)
-                                    Next
+                                    chmv(cnt) = chml(cnt, 4)
                                 Case "lst"
                                     For bv = 1 To 6
                                         chml(cnt, bv - 1) = GetDiv(Buf, bv)
                                     Next bv
                                     CommForm1.ListBox1.Items.Add(chml(cnt, 1))
-                                    For bp = 0 To 9
-                                        chmv(cnt) = chml(cnt, 4)
-                                    Next
+                                    chmv(cnt) = chml(cnt, 4)
                                 Case "lsa"
                                     mode = 1
                                     cnt = 0
